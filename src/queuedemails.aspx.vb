@@ -4,7 +4,7 @@ Imports Telerik.Web.UI
 Imports System.Text.RegularExpressions
 Imports Passwordstate
 
-Partial Class help_queuedemails
+Partial Public Class help_queuedemails
     Inherits System.Web.UI.Page
 
     Protected WithEvents litHead As Global.System.Web.UI.WebControls.Literal
@@ -39,6 +39,8 @@ Partial Class help_queuedemails
                 PurgeButton.OnClientClick = vbNullString
                 PurgeButton.CssClass = "stLink_Disabled"
             End If
+
+            LoadGridFilterState()
         End If
 
     End Sub
@@ -90,6 +92,7 @@ Partial Class help_queuedemails
         If Session("GridFilter_QueuedEmail") <> "" Then
             PopulateFilterBoxes()
         End If
+        SaveGridFilterState()
     End Sub
 
     ''' <summary>
@@ -146,8 +149,8 @@ Partial Class help_queuedemails
             textBox.Text = fieldValue
         Next
 
-        ' Clearing the key makes the filter boxes fill once per saved filter; later DataBound
-        ' events then leave them alone.
+        ' Clearing the key makes the filter boxes fill once per saved filter; RadGrid1_DataBound
+        ' then saves the filter in force again.
         Session("GridFilter_QueuedEmail") = ""
     End Sub
 

@@ -8,6 +8,7 @@ Namespace ASP
 <System.Runtime.CompilerServices.CompilerGlobalScope()>
 Partial Public Class help_queuedemails_aspx
     Inherits Global.help_queuedemails
+    Implements System.Web.SessionState.IRequiresSessionState
 
     ''' <summary>
     ''' Set once by the first instance, then reused by every later instance so the resource and
