@@ -9,6 +9,7 @@ FASTCGI_PORT=${FASTCGI_PORT:-9000}
 RUN=$PWD/.run
 
 start() {
+  stop
   mkdir -p "$RUN"
   service postgresql start > /dev/null
   su postgres -c "psql -tAc \"SELECT 1 FROM pg_roles WHERE rolname = 'queuedemails'\"" | grep -q 1 ||
