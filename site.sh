@@ -1,7 +1,7 @@
 #!/usr/bin/env bash
 # bash site.sh start: starts PostgreSQL (role, database and table made when missing), builds the site
 # and serves it with Mono's FastCGI server behind nginx on 127.0.0.1:$PORT (8080 unless set).
-# bash site.sh stop: stops the site. bash site.sh test: starts the site, runs the tests, stops it.
+# bash site.sh stop: stops the site (and PostgreSQL when the start started it). bash site.sh test: starts the site, runs the tests, stops it.
 set -euo pipefail
 cd "$(dirname "$0")"
 PORT=${PORT:-8080}
@@ -11,7 +11,10 @@ RUN=$PWD/.run
 start() {
   stop
   mkdir -p "$RUN"
-  service postgresql start > /dev/null
+  if ! service postgresql status > /dev/null; then
+    service postgresql start > /dev/null
+    touch "$RUN/postgresql"
+  fi
   su postgres -c "psql -tAc \"SELECT 1 FROM pg_roles WHERE rolname = 'queuedemails'\"" | grep -q 1 ||
     su postgres -c "psql -qc \"CREATE ROLE queuedemails LOGIN PASSWORD 'queuedemails'\""
   su postgres -c "psql -tAc \"SELECT 1 FROM pg_database WHERE datname = 'queuedemails'\"" | grep -q 1 ||
@@ -54,7 +57,8 @@ EOF
 stop() {
   [ -f "$RUN/nginx.pid" ] && kill "$(cat "$RUN/nginx.pid")" 2> /dev/null || true
   [ -f "$RUN/mono.pid" ] && kill "$(cat "$RUN/mono.pid")" 2> /dev/null || true
-  rm -f "$RUN/nginx.pid" "$RUN/mono.pid"
+  [ -f "$RUN/postgresql" ] && service postgresql stop > /dev/null || true
+  rm -f "$RUN/nginx.pid" "$RUN/mono.pid" "$RUN/postgresql"
 }
 
 case "${1:-}" in
