@@ -274,7 +274,7 @@ Namespace Telerik.Web.UI
                     If ViewState("Function_" & column.UniqueName) IsNot Nothing Then column.CurrentFilterFunction = CType(ViewState("Function_" & column.UniqueName), GridKnownFunction)
                     Dim cell As New TableCell() With {.ID = column.UniqueName}
                     filter.Cells.Add(cell)
-                    Dim box As New TextBox() With {.ID = "FilterTextBox_" & column.UniqueName, .Width = column.FilterControlWidth}
+                    Dim box As New TextBox() With {.ID = "FilterTextBox_" & column.UniqueName, .Width = column.FilterControlWidth, .Text = Posted("FilterTextBox_", column)}
                     Dim menu As New DropDownList() With {.ID = "FilterFunction_" & column.UniqueName, .CssClass = "rgFilter"}
                     For Each item As ListItem In FilterMenu.Items
                         menu.Items.Add(item.Text)
@@ -284,7 +284,6 @@ Namespace Telerik.Web.UI
                     If column.AutoPostBackOnFilter Then box.Attributes("onchange") = menu.Attributes("onchange")
                     cell.Controls.Add(box)
                     cell.Controls.Add(menu)
-                    box.Text = Posted("FilterTextBox_", column)
                 Next
             End If
 
