@@ -132,9 +132,9 @@ Partial Public Class help_queuedemails
                 If Not TypeOf column Is GridTemplateColumn Then
                     Continue For
                 End If
-                Dim column2 As GridTemplateColumn = DirectCast(column, GridTemplateColumn)
-                If fieldName.Equals(column2.DataField) Then
-                    templateColumn = column2
+                Dim candidate As GridTemplateColumn = DirectCast(column, GridTemplateColumn)
+                If fieldName.Equals(candidate.DataField) Then
+                    templateColumn = candidate
                     Exit For
                 End If
             Next
