@@ -35,10 +35,7 @@ Partial Public Class help_queuedemails_aspx
         Me.AppRelativeVirtualPath = "~/help/queuedemails.aspx"
         If Not __initialized Then
             __stringResource = Me.ReadStringResource()
-            ' New String(1) gives two slots: the markup file and its code file.
-            Dim dependencies As String() = New String(1) {}
-            dependencies(0) = "~/help/queuedemails.aspx"
-            dependencies(1) = "~/help/queuedemails.aspx.vb"
+            Dim dependencies As String() = {"~/help/queuedemails.aspx", "~/help/queuedemails.aspx.vb"}
             ' Changes to either listed file invalidate this page type, because FrameworkInitialize
             ' registers these dependencies.
             __fileDependencies = Me.GetWrappedFileDependencies(dependencies)
@@ -217,7 +214,7 @@ Partial Public Class help_queuedemails_aspx
     <DebuggerNonUserCode()>
     Private Function __BuildControl__control8() As RadCodeBlock
         Dim codeBlock As New RadCodeBlock()
-        CType(codeBlock, Control).SetRenderMethodDelegate(New RenderMethod(AddressOf __Render__control8))
+        codeBlock.SetRenderMethodDelegate(New RenderMethod(AddressOf __Render__control8))
         Me.__PageInspector_SetTraceData(New Object() {codeBlock, Nothing, 1761, 980, False})
         Return codeBlock
     End Function
@@ -475,16 +472,11 @@ Partial Public Class help_queuedemails_aspx
         column.DataType = GetType(DateTime)
         column.HeaderStyle.HorizontalAlign = WebControls.HorizontalAlign.Left
         column.ItemStyle.HorizontalAlign = WebControls.HorizontalAlign.Left
-        Dim itemStyle As WebControls.TableItemStyle = column.ItemStyle
         ' Cell and header both use 160px so they stay aligned. The filter box is 140px so it fits
         ' inside the cell.
-        Dim width As New WebControls.Unit(160.0R, WebControls.UnitType.Pixel)
-        itemStyle.Width = width
-        Dim headerStyle As WebControls.TableItemStyle = column.HeaderStyle
-        width = New WebControls.Unit(160.0R, WebControls.UnitType.Pixel)
-        headerStyle.Width = width
-        width = New WebControls.Unit(140.0R, WebControls.UnitType.Pixel)
-        column.FilterControlWidth = width
+        column.ItemStyle.Width = New WebControls.Unit(160.0R, WebControls.UnitType.Pixel)
+        column.HeaderStyle.Width = New WebControls.Unit(160.0R, WebControls.UnitType.Pixel)
+        column.FilterControlWidth = New WebControls.Unit(140.0R, WebControls.UnitType.Pixel)
         ' Not reorderable, so the queue date always stays the first column.
         column.Reorderable = False
         column.AutoPostBackOnFilter = False
@@ -848,12 +840,8 @@ Partial Public Class help_queuedemails_aspx
     ''' </summary>
     <DebuggerNonUserCode()>
     Private Sub __BuildControl__control20(__ctrl As GridTableView)
-        Dim keyNames As String() = New String(0) {}
-        keyNames(0) = "Category"
-        __ctrl.DataKeyNames = keyNames
-        keyNames = New String(0) {}
-        keyNames(0) = "Category"
-        __ctrl.ClientDataKeyNames = keyNames
+        __ctrl.DataKeyNames = New String() {"Category"}
+        __ctrl.ClientDataKeyNames = New String() {"Category"}
         __ctrl.PagerStyle.Mode = GridPagerMode.NextPrevAndNumeric
         __BuildControl__control21(__ctrl.Columns)
     End Sub
@@ -940,8 +928,7 @@ Partial Public Class help_queuedemails_aspx
         ' as LINQ expressions.
         grid.EnableLinqExpressions = False
         grid.AllowFilteringByColumn = True
-        Dim width As New WebControls.Unit(100.0R, WebControls.UnitType.Percentage)
-        grid.Width = width
+        grid.Width = New WebControls.Unit(100.0R, WebControls.UnitType.Percentage)
         __BuildControl__control20(grid.MasterTableView)
         __BuildControl__control51(grid.GroupingSettings)
         __BuildControl__control52(grid.ClientSettings)
@@ -1085,8 +1072,7 @@ Partial Public Class help_queuedemails_aspx
         ' The order of AddParsedSubObject calls is the render order: header markup, icon, help
         ' text, grid, spacer, then the links separated by the pipe literals, then the closing
         ' markup.
-        Dim width As New WebControls.Unit(100.0R, WebControls.UnitType.Percentage)
-        panel.Width = width
+        panel.Width = New WebControls.Unit(100.0R, WebControls.UnitType.Percentage)
         panel.CssClass = "mainPanel"
         CType(panel, IAttributeAccessor).SetAttribute("Style", "overflow: auto;")
         header = __BuildControl__control18()
