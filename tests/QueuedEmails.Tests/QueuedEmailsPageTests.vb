@@ -68,7 +68,7 @@ Public Class QueuedEmailsPageTests
     End Function
 
     <Fact>
-    Public Sub Job1_GridShowsQueuedEmailsHtmlEncodedTenToAPage()
+    Public Sub GridShowsQueuedEmailsHtmlEncodedTenToAPage()
         Queue(0, "<b>Expiry</b>")
         For minute As Integer = 1 To 10
             Queue(minute, "Password Reset")
@@ -81,7 +81,7 @@ Public Class QueuedEmailsPageTests
     End Sub
 
     <Fact>
-    Public Sub Job1_GridPagesAndSortsByHeader()
+    Public Sub GridPagesAndSortsByHeader()
         For minute As Integer = 1 To 11
             Queue(minute, "Category " & (minute Mod 3))
         Next
@@ -95,7 +95,7 @@ Public Class QueuedEmailsPageTests
     End Sub
 
     <Fact>
-    Public Sub Job2_SignedOutGoesToSignInAndNonAdministratorTo404()
+    Public Sub SignedOutGoesToSignInAndNonAdministratorTo404()
         Dim response As HttpResponseMessage = New HttpClient(New HttpClientHandler() With {.AllowAutoRedirect = False}).GetAsync(Site & Page).Result
         Assert.Equal(HttpStatusCode.Found, response.StatusCode)
         Assert.Equal("/signin.aspx?ReturnUrl=%2fhelp%2fqueuedemails.aspx", response.Headers.Location.OriginalString)
@@ -105,7 +105,7 @@ Public Class QueuedEmailsPageTests
     End Sub
 
     <Fact>
-    Public Sub Job3_PassiveNodeDisablesPurge()
+    Public Sub PassiveNodeDisablesPurge()
         Dim purge As String = Regex.Match(Open(SignIn(True, True)), "<a id=""PurgeButton""[^>]*>").Value
         Assert.Contains("stLink_Disabled", purge)
         Assert.DoesNotContain("onclick", purge)
@@ -113,7 +113,7 @@ Public Class QueuedEmailsPageTests
     End Sub
 
     <Fact>
-    Public Sub Job4_PurgeEmptiesQueueAndGrid()
+    Public Sub PurgeEmptiesQueueAndGrid()
         Queue(1, "Password Reset")
         Dim client As HttpClient = SignIn(True)
         Dim html As String = PostBack(client, Open(client), "PurgeButton").Content.ReadAsStringAsync().Result
@@ -123,7 +123,7 @@ Public Class QueuedEmailsPageTests
     End Sub
 
     <Fact>
-    Public Sub Job5_RefreshShowsEmailQueuedSinceOpening()
+    Public Sub RefreshShowsEmailQueuedSinceOpening()
         Dim client As HttpClient = SignIn(True)
         Dim html As String = Open(client)
         Queue(7, "Password Reset")
@@ -133,7 +133,7 @@ Public Class QueuedEmailsPageTests
     End Sub
 
     <Fact>
-    Public Sub Job6_ReturnGoesToAdministration()
+    Public Sub ReturnGoesToAdministration()
         Dim client As HttpClient = SignIn(True)
         Dim response As HttpResponseMessage = PostBack(client, Open(client), "ReturnButton")
         Assert.Equal(HttpStatusCode.Found, response.StatusCode)
@@ -141,7 +141,7 @@ Public Class QueuedEmailsPageTests
     End Sub
 
     <Fact>
-    Public Sub Job7_FilterBoxFiltersByContainsIgnoringCaseAndMenuKeepsElevenFunctions()
+    Public Sub FilterBoxFiltersByContainsIgnoringCaseAndMenuKeepsElevenFunctions()
         Queue(1, "Password Reset")
         Queue(2, "Expiry Notice")
         Dim client As HttpClient = SignIn(True)
@@ -153,7 +153,7 @@ Public Class QueuedEmailsPageTests
     End Sub
 
     <Fact>
-    Public Sub Job7_FiltersOfTwoColumnsHoldTogetherAndClearOneByOne()
+    Public Sub FiltersOfTwoColumnsHoldTogetherAndClearOneByOne()
         Queue(1, "Password Reset")
         Queue(2, "Expiry Notice")
         Queue(12, "Expiry Notice")
@@ -166,7 +166,7 @@ Public Class QueuedEmailsPageTests
     End Sub
 
     <Fact>
-    Public Sub Job8_FilterIsInForceAgainWhenComingBack()
+    Public Sub FilterIsInForceAgainWhenComingBack()
         Queue(1, "Password Reset")
         Queue(2, "Expiry Notice")
         Dim client As HttpClient = SignIn(True)
@@ -179,7 +179,7 @@ Public Class QueuedEmailsPageTests
     End Sub
 
     <Fact>
-    Public Sub Job9_UnreadableQueueOpensEmptyAndIsLogged()
+    Public Sub UnreadableQueueOpensEmptyAndIsLogged()
         Queue(1, "Password Reset")
         Dim log As String = IO.Path.Combine(AppContext.BaseDirectory, "../../../../../src/App_Data/DebugInfo.log")
         Dim before As Integer = If(IO.File.Exists(log), IO.File.ReadAllText(log), "").Split("General Error").Length
